@@ -32,7 +32,7 @@ Module Globals_Renamed
     ''' <summary>
     ''' The only section value that can change; it is shared module-wide.
     ''' </summary>
-    Public m_section As String
+    Public m_section As String = m_section_main
 
     Public Const m_demoLimit As Integer = 10
     Public m_everyOccurrence As Integer
