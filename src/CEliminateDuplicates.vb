@@ -26,6 +26,10 @@ Imports ElnetoRegistration
     Private Sub Class_Terminate_Renamed()
         m_engine = Nothing
     End Sub
+    Protected Overrides Sub Finalize()
+        Class_Terminate_Renamed()
+        MyBase.Finalize()
+    End Sub
 
     Private ReadOnly Property IModuleAPI_Key() As String Implements IModuleAPI.Key
         Get
