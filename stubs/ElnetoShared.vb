@@ -2,9 +2,9 @@
 ' and a folder listing. Only what CEliminateDuplicates uses.
 Namespace ElnetoShared
     Public Module CYSUtil
-        ''' <summary>The title of the program hosting the module (its entry assembly); settings are stored under it.</summary>
+        ''' <summary>The title of the program hosting the module (its application domain's); settings are stored under it.</summary>
         Public Function YSUtil_GetAppTitle() As String
-            Return Reflection.Assembly.GetEntryAssembly().GetName().Name
+            Return IO.Path.GetFileNameWithoutExtension(AppDomain.CurrentDomain.FriendlyName)
         End Function
 
         ''' <summary>There is no window here: the box goes to standard error and is answered OK at once.</summary>
