@@ -92,9 +92,9 @@ ErrorHandler:
     Private Function IModuleAPI_YSShutdown() As Integer Implements IModuleAPI.YSShutdown
         On Error GoTo ErrorHandler
 
-        Dim su As Redemption.MAPIUtils = CType(CreateObject("SSOutlook.SSMAPIUtils"), Redemption.MAPIUtils)
-        su.Cleanup()
-        su = Nothing
+        Dim mapiUtils As Redemption.MAPIUtils = CType(CreateObject("SSOutlook.SSMAPIUtils"), Redemption.MAPIUtils)
+        mapiUtils.Cleanup()
+        mapiUtils = Nothing
 
         Dim log As New CLog()
         log.SaveMessage(m_section, "Shutdown", m_section & " is stopping", False)
